@@ -11,7 +11,7 @@ Partial Public Class DrpdwnProvider1
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents ScriptManager As Global.System.Web.UI.ScriptManager
+    Protected ScriptManager As Global.System.Web.UI.ScriptManager
 
     '''<summary>
     '''uwgInput1 control.

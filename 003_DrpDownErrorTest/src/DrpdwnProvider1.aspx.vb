@@ -504,7 +504,7 @@ Public Class DrpdwnProvider1
         dt.Columns.Add("col_value", Type.GetType("System.String"))
 
 
-        Dim dr
+        Dim dr As DataRow
         ' This gives 200 entries, "Item 1" through "Item 200".
         For iCtr As Integer = 1 To 200
 
