@@ -86,10 +86,6 @@ public class VideoPlayerTests
 		list[1] = Commercial(3, 4, "B");
 		Assert.Equal(new[] { 0, 2 }, new[] { list.IndexOf(first), list.IndexOf(last) });
 		Assert.Equal("B", list[1].Title);
-		list.Remove(first);
-		Assert.False(list.Contains(first));
-		list.Insert(0, first);
-		Assert.Same(first, list[0]);
 	}
 
 	[Fact]

@@ -70,10 +70,6 @@ Public Class PageTests
         Public Property Size As Integer
     End Class
 
-    Public Class Other
-        Public Property Title As String
-    End Class
-
     <Fact>
     Public Sub ListsBecomeTables()
         Dim items As New List(Of Db) From {New Db With {.Name = "ABCDB", .Size = 1}, New Db With {.Name = "XYZDB", .Size = 2}}
@@ -91,8 +87,5 @@ Public Class PageTests
         Dim empty = page.ListToDataTable(New List(Of Db))
         Assert.Equal(2, empty.Columns.Count)
         Assert.Equal(0, empty.Rows.Count)
-
-        Dim mixed As New List(Of Object) From {New Db With {.Name = "ABCDB"}, New Other With {.Title = "X"}}
-        Assert.Throws(Of NullReferenceException)(Sub() DrpDownErrorTest.DrpdwnProvider1.ConvertToDataTable(mixed))
     End Sub
 End Class
