@@ -45,7 +45,7 @@ namespace Infragistics.Web.UI.Framework
 			if (id >= nl.Count || id < 0)
 				throw new ArgumentException(string.Format(SR.GetString("LE_CE_GetProperty"), id));
 
-			return this.GetValue((string)nl[id], string.Empty);
+			return (string)this.GetValue((string)nl[id], string.Empty);
 		}
 
 		protected void SetProperty(int id, string value)

@@ -22,10 +22,9 @@ namespace Infragistics.Web.UI.Framework
 				((IStateManager)this).TrackViewState();
 		}
 
-		protected T GetValue<T>(string key, T defaultValue)
+		protected object GetValue(string key, object defaultValue)
 		{
-			object value = this._viewState[key];
-			return value == null ? defaultValue : (T)value;
+			return this._viewState[key] ?? defaultValue;
 		}
 
 		protected void SetValue(string key, object value)
