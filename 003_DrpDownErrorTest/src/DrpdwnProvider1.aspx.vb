@@ -176,12 +176,12 @@ Public Class DrpdwnProvider1
         'Set place holder
         phF = Master.FindControl("ContentPlaceHolder1")
         ' The page needs a master page with ContentPlaceHolder1 that contains PlaceHolder1.
-        ' Otherwise phF is Nothing and the Controls.Add call at 275 fails.
+        ' Otherwise phF is Nothing and the FindControl call below fails.
         phPlaceHolder = phF.FindControl("PlaceHolder1")
         lblCtrError.Text = String.Empty
 
 
-        ' Cache is shared by every session of the application, unlike the Session entry at 402.
+        ' Cache is shared by every session of the application, unlike the Session entry below.
         Cache("NewMaster") = "NO"
 
         dsPurchasingInput = New DataSet()
@@ -202,9 +202,9 @@ Public Class DrpdwnProvider1
                 dr = dsWebGrid.Tables(0).Select(sMasterCol, "TableName")
 
                 dtInput1 = New DataTable("dtInput1")
-                ' The grid's data key must match the hidden column key at 347 and the table column
-                ' at 367, which is the table's primary key; renaming one of them breaks row
-                ' lookup.
+                ' The grid's data key must match the hidden IDENTITY column's key and the table
+                ' column of that name, which is the table's primary key; renaming one of them
+                ' breaks row lookup.
                 uwgInput1.DataKeyFields = "IDENTITY"
 
                 uwgInput1.Behaviors.CreateBehavior(Of EditingCore)()
@@ -226,10 +226,8 @@ Public Class DrpdwnProvider1
 
                     'Declare new bound column here
                     bdf = New BoundDataField(True)
-
-                    bdf = New BoundDataField(True)
-                    ' Column key, header, data field and the table column at 260 all come from
-                    ' DisplayName, so the rows at 387 and 394 rely on the names "DBName" and
+                    ' Column key, header, data field and the table column all come from
+                    ' DisplayName, so the sample rows below rely on the names "DBName" and
                     ' "DBType".
                     bdf.Key = dr(iCtr)(1).ToString()
                     bdf.Header.Text = dr(iCtr)(1).ToString()
@@ -357,7 +355,7 @@ Public Class DrpdwnProvider1
                     identityColumn.ColumnName = "IDENTITY"
                     identityColumn.DataType = GetType(Integer)
                     ' Seed 1 and step 1 give the two sample rows IDENTITY 1 and 2; the PrimaryKey
-                    ' set at 373 then rejects duplicates.
+                    ' set below then rejects duplicates.
                     identityColumn.AutoIncrement = True
                     identityColumn.AutoIncrementSeed = 1
                     identityColumn.AutoIncrementStep = 1
@@ -469,8 +467,8 @@ Public Class DrpdwnProvider1
         uwgInput1.Columns.Clear()
         uwgInput1.EditorProviders.Clear()
 
-        ' EditingCore stays Nothing until CreateBehavior runs at 231, so on the first call there
-        ' are no column settings to clear.
+        ' EditingCore stays Nothing until createWebGrid calls CreateBehavior, so on the first call
+        ' there are no column settings to clear.
         If Not IsNothing(uwgInput1.Behaviors.EditingCore) Then
             uwgInput1.Behaviors.EditingCore.Behaviors.CellEditing.ColumnSettings.Clear()
         End If
