@@ -214,12 +214,11 @@ namespace Infragistics.Web.UI.DisplayControls
 			// LoadViewState reads these entries back by position, so the order base, linked,
 			// embedded must stay the same in both methods. A collection that was never created is
 			// saved as null.
-			var savedState = new ArrayList() { 
+			return new ArrayList() { 
 			  base.SaveViewState(),
 			  this._linkedCommercialsCollection != null ? ((IStateManager)this._linkedCommercialsCollection).SaveViewState() : null,
 			  this._embeddedCommercials!= null ? ((IStateManager)this._embeddedCommercials).SaveViewState() : null,
 			};
-			return savedState;
 		}
 
 		protected override void LoadViewState(object savedState)

@@ -57,7 +57,7 @@ namespace Infragistics.Web.UI.Framework
 			// Trimmed before the check, so surrounding spaces are allowed, but a space, comma,
 			// quote or bracket inside the name is rejected.
 			value = value.Trim();
-			if ((value.IndexOfAny(ClientControlClientEventsBase._illegalChars)) >= 0)
+			if (value.IndexOfAny(ClientControlClientEventsBase._illegalChars) >= 0)
 				throw new ArgumentException(SR.GetString("LE_CE_InvalidChars"), value);
 
 			this.SetValue((string)nl[id], value);
